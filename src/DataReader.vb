@@ -308,7 +308,7 @@ Module DataReader
                         sbArticle.Append(Mid(recStr, keepFrom))
                     ElseIf recIdx = recIdxEnd Then
                         ' Last record: from start to endOffset
-                        keepTo = CType(rawEnd - ((recIdxEnd - 1) * 300), Integer)
+                        keepTo = CType(rawEnd - ((recIdxEnd - 1) * 300), Integer) + 1
                         keepTo = Math.Max(1, Math.Min(keepTo, 300))
                         sbArticle.Append(Mid(recStr, 1, keepTo))
                     Else

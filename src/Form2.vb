@@ -337,6 +337,7 @@ Public Class Form2
     ''' Find next occurrence
     ''' </summary>
     Private Sub btnFindNext_Click(sender As Object, e As EventArgs) Handles btnFindNext.Click
+        searchStart = rtbArticle.SelectionStart + rtbArticle.SelectionLength
         FindText()
     End Sub
 
@@ -351,8 +352,8 @@ Public Class Form2
                 Return
             End If
 
-            ' Get the starting position (current selection or start)
-            Dim startPos As Integer = rtbArticle.SelectionStart + rtbArticle.SelectionLength
+            ' Find starts at the top, Find Next after the selection
+            Dim startPos As Integer = searchStart
 
             ' If we're past the end, reset to start
             If startPos >= rtbArticle.TextLength Then
