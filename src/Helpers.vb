@@ -102,7 +102,7 @@ Friend Module Helpers
     End Function
     Public Sub SavePass(ByVal compKey As String, ByVal password As String)
         Try
-            Dim path As String = BasePath & "\Lst\SalInfo.Lst"
+            Dim path As String = BasePath & "\LST\SalInfo.Lst"
             Dim data As String = compKey & Chr(14) & password
             Dim encodedValues As String = ""
             Dim encodedData As String = ""
@@ -137,7 +137,7 @@ Friend Module Helpers
     Public Function ReadPass() As String
         Dim decodedData As String = ""
         Try
-            Dim path As String = BasePath & "\Lst\SalInfo.Lst"
+            Dim path As String = BasePath & "\LST\SalInfo.Lst"
             If Not File.Exists(path) Then Return ""
 
 
