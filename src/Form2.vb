@@ -28,6 +28,12 @@ Public Class Form2
     Private printLineIndex As Integer = 0
 
     ''' <summary>
+    ''' True while Load All runs; showing an article or closing the form sets it False and so ends
+    ''' the load.
+    ''' </summary>
+    Private loadingAll As Boolean = False
+
+    ''' <summary>
     ''' Load the form and show the article
     ''' </summary>
     Private Sub Form2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -61,6 +67,7 @@ Public Class Form2
     ''' </summary>
     Private Sub LoadArticle(articleNum As Integer)
         Try
+            loadingAll = False
             ' With no file or no articles the box and labels stay as they were.
             If FILE_NAME = "" Then Return
             If totalArticles = 0 Then Return
@@ -270,6 +277,7 @@ Public Class Form2
             articleLines.Clear()
 
             ' Load all articles
+            loadingAll = True
             For i As Integer = 0 To totalArticles
                 Dim artText As String = DataReader.ReadArticle(Gl_WantedVersionIs, FILE_NAME, i)
                 If artText <> "" Then
@@ -282,10 +290,13 @@ Public Class Form2
                 ' Keeps the window repainting during a long load; currentArticle is not changed by
                 ' loading all.
                 Application.DoEvents()
+                ' Next, Prev, Go or Close clicked meanwhile ends the load and keeps what they show.
+                If Not loadingAll Then Exit For
             Next
 
             Me.Cursor = Cursors.Default
-            lblArticleNum.Text = "All Articles Loaded"
+            If loadingAll Then lblArticleNum.Text = "All Articles Loaded"
+            loadingAll = False
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             MessageBox.Show("Error loading all: " & ex.Message)
@@ -415,10 +426,11 @@ Public Class Form2
         Try
             Dim lineHeight As Single = 20
             Dim y As Single = e.MarginBounds.Top
-            Dim printFont As New Font("Times New Roman", 12)
+            ' The form's own fonts, so that no font is made, and left undisposed, on each page.
+            Dim printFont As Font = normalFont
 
             ' Print header with law name
-            Dim headerFont2 As New Font("Times New Roman", 14, FontStyle.Bold)
+            Dim headerFont2 As Font = headerFont
             e.Graphics.DrawString(currentLawName, headerFont2, Brushes.Black, e.MarginBounds.Left, y)
             ' The law name is repeated at the top of every page and takes two line heights.
             y += lineHeight * 2
@@ -427,16 +439,18 @@ Public Class Form2
             While printLineIndex < articleLines.Count
                 ' With a fixed 20-unit line, a 900-unit margin height fits 43 lines after the
                 ' header: lines start 40 below the top and stop once the next would pass the
-                ' bottom.
-                If y + lineHeight > e.MarginBounds.Bottom Then
+                ' bottom. A paragraph wider than the margins wraps and takes the height it needs; one
+                ' taller than a page still starts a page.
+                Dim lineSize As SizeF = e.Graphics.MeasureString(articleLines(printLineIndex), printFont, e.MarginBounds.Width)
+                If y + Math.Max(lineHeight, lineSize.Height) > e.MarginBounds.Bottom AndAlso y > e.MarginBounds.Top + lineHeight * 2 Then
                     e.HasMorePages = True
                     Return
                 End If
 
                 ' Prints the plain text of articleLines in black, without the on-screen fonts and
                 ' colours.
-                e.Graphics.DrawString(articleLines(printLineIndex), printFont, Brushes.Black, e.MarginBounds.Left, y)
-                y += lineHeight
+                e.Graphics.DrawString(articleLines(printLineIndex), printFont, Brushes.Black, New RectangleF(e.MarginBounds.Left, y, e.MarginBounds.Width, e.MarginBounds.Bottom - y))
+                y += Math.Max(lineHeight, lineSize.Height)
                 printLineIndex += 1
             End While
 
@@ -485,6 +499,7 @@ Public Class Form2
     ''' </summary>
     Private Sub Form2_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Also covers closing by the title bar, which bypasses btnClose.
+        loadingAll = False
         Form1.EnableForm()
     End Sub
 End Class

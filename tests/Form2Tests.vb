@@ -102,6 +102,22 @@ Public Class Form2Tests
     End Sub
 
     <Fact>
+    Public Sub NextOrCloseDuringLoadAllEndsTheLoad()
+        Dim viewer As Form2 = OpenLaw(1)
+        ' Clicked while the load lets the window work between articles
+        viewer.BeginInvoke(New MethodInvoker(AddressOf viewer.btnNext.PerformClick))
+        viewer.btnLoadAll.PerformClick()
+
+        Assert.Equal({"Article 1", "A company is a contract between two or more persons.", ""}, viewer.rtbArticle.Lines)
+        Assert.Equal("Article: 1", viewer.lblArticleNum.Text)
+
+        viewer.BeginInvoke(New MethodInvoker(AddressOf viewer.btnClose.PerformClick))
+        viewer.btnLoadAll.PerformClick()
+        Assert.True(viewer.IsDisposed)
+        Assert.Equal(1, viewer.rtbArticle.Lines.Count(Function(line) line.StartsWith("─")))
+    End Sub
+
+    <Fact>
     Public Sub FindStartsAtTheTopAndFindNextAfterTheSelection()
         Dim viewer As Form2 = OpenLaw(1)
         viewer.btnLoadAll.PerformClick()
@@ -145,6 +161,24 @@ Public Class Form2Tests
 
         ' 53 lines: 43 on the first page, the rest on the second, then a new job starts again
         Assert.Equal({True, False, True}, morePages)
+    End Sub
+
+    <Fact>
+    Public Sub PrintWrapsALongParagraphInsideTheMargins()
+        Dim viewer As Form2 = OpenLaw(1)
+        viewer.txtGoTo.Text = "2"
+        viewer.btnGoTo.PerformClick()
+
+        Dim printPage = GetType(Form2).GetMethod("PrintArticle", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Using page As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(page)
+            printPage.Invoke(viewer, {viewer, New PrintPageEventArgs(g, New Rectangle(100, 100, 650, 900), New Rectangle(0, 0, 850, 1100), New PageSettings())})
+
+            Dim inked = Function(left As Integer, right As Integer, top As Integer, bottom As Integer) _
+                Enumerable.Range(left, right - left).Any(Function(x) Enumerable.Range(top, bottom - top).Any(Function(y) page.GetPixel(x, y).A > 0))
+            ' Nothing past the right margin, and the paragraph goes on under its first line
+            Assert.False(inked(750, 850, 0, 1100))
+            Assert.True(inked(100, 750, 180, 200))
+        End Using
     End Sub
 
     <Fact>
