@@ -441,8 +441,8 @@ Public Class Form2
                 ' header: lines start 40 below the top and stop once the next would pass the
                 ' bottom. A paragraph wider than the margins wraps and takes the height it needs; one
                 ' taller than a page still starts a page.
-                Dim lineSize As SizeF = e.Graphics.MeasureString(articleLines(printLineIndex), printFont, e.MarginBounds.Width)
-                If y + Math.Max(lineHeight, lineSize.Height) > e.MarginBounds.Bottom AndAlso y > e.MarginBounds.Top + lineHeight * 2 Then
+                Dim lineStep As Single = Math.Max(lineHeight, e.Graphics.MeasureString(articleLines(printLineIndex), printFont, e.MarginBounds.Width).Height)
+                If y + lineStep > e.MarginBounds.Bottom AndAlso y > e.MarginBounds.Top + lineHeight * 2 Then
                     e.HasMorePages = True
                     Return
                 End If
@@ -450,7 +450,7 @@ Public Class Form2
                 ' Prints the plain text of articleLines in black, without the on-screen fonts and
                 ' colours.
                 e.Graphics.DrawString(articleLines(printLineIndex), printFont, Brushes.Black, New RectangleF(e.MarginBounds.Left, y, e.MarginBounds.Width, e.MarginBounds.Bottom - y))
-                y += Math.Max(lineHeight, lineSize.Height)
+                y += lineStep
                 printLineIndex += 1
             End While
 

@@ -148,14 +148,10 @@ Public Class Form2Tests
         viewer.txtGoTo.Text = "2"
         viewer.btnGoTo.PerformClick()
 
-        ' The handler that Print hands to the PrintDocument, on pages of 900 units
-        Dim printPage = GetType(Form2).GetMethod("PrintArticle", BindingFlags.Instance Or BindingFlags.NonPublic)
         Dim morePages As New List(Of Boolean)
         Using page As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(page)
             For i As Integer = 1 To 3
-                Dim e As New PrintPageEventArgs(g, New Rectangle(100, 100, 650, 900), New Rectangle(0, 0, 850, 1100), New PageSettings())
-                printPage.Invoke(viewer, {viewer, e})
-                morePages.Add(e.HasMorePages)
+                morePages.Add(PrintPage(viewer, g).HasMorePages)
             Next
         End Using
 
@@ -169,9 +165,8 @@ Public Class Form2Tests
         viewer.txtGoTo.Text = "2"
         viewer.btnGoTo.PerformClick()
 
-        Dim printPage = GetType(Form2).GetMethod("PrintArticle", BindingFlags.Instance Or BindingFlags.NonPublic)
         Using page As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(page)
-            printPage.Invoke(viewer, {viewer, New PrintPageEventArgs(g, New Rectangle(100, 100, 650, 900), New Rectangle(0, 0, 850, 1100), New PageSettings())})
+            PrintPage(viewer, g)
 
             Dim inked = Function(left As Integer, right As Integer, top As Integer, bottom As Integer) _
                 Enumerable.Range(left, right - left).Any(Function(x) Enumerable.Range(top, bottom - top).Any(Function(y) page.GetPixel(x, y).A > 0))
@@ -180,6 +175,16 @@ Public Class Form2Tests
             Assert.True(inked(100, 750, 180, 200))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Prints one page through the handler that Print hands to the PrintDocument, within margins of
+    ''' 650 by 900 units.
+    ''' </summary>
+    Private Shared Function PrintPage(viewer As Form2, g As Graphics) As PrintPageEventArgs
+        Dim e As New PrintPageEventArgs(g, New Rectangle(100, 100, 650, 900), New Rectangle(0, 0, 850, 1100), New PageSettings())
+        GetType(Form2).GetMethod("PrintArticle", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(viewer, {viewer, e})
+        Return e
+    End Function
 
     <Fact>
     Public Sub CloseByButtonOrEscapeEnablesTheMainWindow()
