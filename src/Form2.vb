@@ -426,12 +426,10 @@ Public Class Form2
         Try
             Dim lineHeight As Single = 20
             Dim y As Single = e.MarginBounds.Top
-            ' The form's own fonts, so that no font is made, and left undisposed, on each page.
-            Dim printFont As Font = normalFont
 
-            ' Print header with law name
-            Dim headerFont2 As Font = headerFont
-            e.Graphics.DrawString(currentLawName, headerFont2, Brushes.Black, e.MarginBounds.Left, y)
+            ' Print header with law name; the form's own fonts, so that no font is made, and left
+            ' undisposed, on each page.
+            e.Graphics.DrawString(currentLawName, headerFont, Brushes.Black, e.MarginBounds.Left, y)
             ' The law name is repeated at the top of every page and takes two line heights.
             y += lineHeight * 2
 
@@ -441,15 +439,15 @@ Public Class Form2
                 ' header: lines start 40 below the top and stop once the next would pass the
                 ' bottom. A paragraph wider than the margins wraps and takes the height it needs; one
                 ' taller than a page still starts a page.
-                Dim lineStep As Single = Math.Max(lineHeight, e.Graphics.MeasureString(articleLines(printLineIndex), printFont, e.MarginBounds.Width).Height)
+                Dim lineStep As Single = Math.Max(lineHeight, e.Graphics.MeasureString(articleLines(printLineIndex), normalFont, e.MarginBounds.Width).Height)
                 If y + lineStep > e.MarginBounds.Bottom AndAlso y > e.MarginBounds.Top + lineHeight * 2 Then
                     e.HasMorePages = True
                     Return
                 End If
 
-                ' Prints the plain text of articleLines in black, without the on-screen fonts and
-                ' colours.
-                e.Graphics.DrawString(articleLines(printLineIndex), printFont, Brushes.Black, New RectangleF(e.MarginBounds.Left, y, e.MarginBounds.Width, e.MarginBounds.Bottom - y))
+                ' Prints the plain text of articleLines in black and the normal font, without the
+                ' on-screen styles.
+                e.Graphics.DrawString(articleLines(printLineIndex), normalFont, Brushes.Black, New RectangleF(e.MarginBounds.Left, y, e.MarginBounds.Width, e.MarginBounds.Bottom - y))
                 y += lineStep
                 printLineIndex += 1
             End While
