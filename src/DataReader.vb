@@ -254,7 +254,7 @@ Module DataReader
             Using fs As New IO.FileStream(ptrPath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
                 ' Record 0 is skipped, so article n sits at bytes n*16 to n*16+15. The first 8
                 ' characters hold the start and the next 8 hold the end.
-                Dim recOffset As Long = CType(articleNum * 16, Long)
+                Dim recOffset As Long = articleNum * 16
                 If recOffset + 16 > fs.Length Then Return ""
                 fs.Seek(recOffset, IO.SeekOrigin.Begin)
                 Dim buf(15) As Byte
